@@ -5,7 +5,6 @@ Partial Public Class MainForm
     Inherits ComponentFactory.Krypton.Toolkit.KryptonForm
 
     Private ProcessID As Integer
-    Private WithEvents LaunchedProcess As Process
 
     Friend WithEvents KryptonButton1 As ComponentFactory.Krypton.Toolkit.KryptonButton
     Friend WithEvents KryptonButton5 As ComponentFactory.Krypton.Toolkit.KryptonButton
@@ -31,7 +30,7 @@ Partial Public Class MainForm
             frmSplash.Hide()
 
             If KryptonComboBox1.Text = "" Then
-                MessageBox.Show("Please select an R engine", "GnG1 Models", vbOKOnly, vbCritical)
+                MessageBox.Show("Please select an R engine", "GnG1 Models", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Exit Sub
             End If
 
@@ -41,17 +40,17 @@ Partial Public Class MainForm
             ' With KryptonCheckBox2 checked, /newXML is sent, and the dataset and parameter names
             ' may be empty.
             If strFilename = "" And KryptonCheckBox2.Checked = False Then
-                MessageBox.Show("Please select the dataset file name", "GnG1 Models", vbOKOnly, vbCritical)
+                MessageBox.Show("Please select the dataset file name", "GnG1 Models", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Exit Sub
             End If
 
             If strParmsFilename = "" And KryptonCheckBox2.Checked = False Then
-                MessageBox.Show("Please select the parameters file name", "GnG1 Models", vbOKOnly, vbCritical)
+                MessageBox.Show("Please select the parameters file name", "GnG1 Models", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 Exit Sub
             End If
 
             If Not System.IO.File.Exists(KryptonComboBox2.Text) Then
-                MessageBox.Show("The R script file was not found. Execution aborted!", "GnG1 Models", vbOKOnly, vbExclamation)
+                MessageBox.Show("The R script file was not found. Execution aborted!", "GnG1 Models", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Sub
             End If
 
@@ -408,14 +407,14 @@ Partial Public Class MainForm
             End If
 
             ' ExitTime and ExitCode must be read before Close, which releases the process handle.
-            MessageBox.Show("GnG1 execution was closed at: " & Proc1.ExitTime & Environment.NewLine & "Quit code: " & strQuitCode, "GnG1 Models", vbOKOnly, vbInformation)
+            MessageBox.Show("GnG1 execution was closed at: " & Proc1.ExitTime & Environment.NewLine & "Quit code: " & strQuitCode, "GnG1 Models", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
             Proc1.Close()
             Proc1 = Nothing
 
         Catch ex As Exception
 
-            MessageBox.Show("The following error(s) occurred:" & Environment.NewLine & Environment.NewLine & ex.Message, "GnG1 Models", vbOKOnly, vbCritical)
+            MessageBox.Show("The following error(s) occurred:" & Environment.NewLine & Environment.NewLine & ex.Message, "GnG1 Models", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Me.KryptonLabel10.Visible = False
             Exit Sub
 

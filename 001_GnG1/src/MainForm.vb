@@ -29,6 +29,9 @@ Partial Public Class MainForm
     Friend WithEvents KryptonButton13 As ComponentFactory.Krypton.Toolkit.KryptonButton
     Friend WithEvents KryptonCheckBox6 As ComponentFactory.Krypton.Toolkit.KryptonCheckBox
 
+    Private Declare Ansi Function GetShortPathName Lib "kernel32" (ByVal lpszLongPath As String, ByVal lpszShortPath As System.Text.StringBuilder, ByVal cchBuffer As Integer) As Integer
+    Private Declare Ansi Function GetLongPathName Lib "kernel32" (ByVal lpszShortPath As String, ByVal lpszLongPath As System.Text.StringBuilder, ByVal cchBuffer As Integer) As Integer
+
     ''' <summary>
     ''' The builder's capacity and the length passed to the three-argument overload are the same
     ''' enum value, so the call writes into a buffer of exactly that size.
@@ -418,7 +421,7 @@ Partial Public Class MainForm
         Application.DoEvents()
         Dim myWebUpdate As New WebUpdate.clsWebUpdate
         'use the code below to alter the update information to your informaton
-        myWebUpdate.url = "https://updates.example/download/"
+        myWebUpdate.url = System.Configuration.ConfigurationManager.AppSettings("UpdateUrl")
         myWebUpdate.updatefile = "update.txt"
         myWebUpdate.setupfilename = "gng1_setup.zip"
         myWebUpdate.appname = "gng1"

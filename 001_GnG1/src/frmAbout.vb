@@ -112,7 +112,7 @@ Public Class frmAbout
         Dim blnResult As Boolean
         Dim objUpd As New WebUpdate.clsWebUpdate
 
-        objUpd.url = "https://www.vendor.example/download/"
+        objUpd.url = System.Configuration.ConfigurationManager.AppSettings("UpdateUrl")
         objUpd.updatefile = "update.txt"
         objUpd.setupfilename = "gng1_setup.zip"
         objUpd.appname = "gng1"
