@@ -571,7 +571,7 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Plot mode disables the output options and clears KryptonCheckBox1 and 2, so /plots is never
-    ''' sent with /readparsetup or /newXML.
+    ''' sent with /readparsetup or /newXML. Leaving plot mode enables them all again.
     ''' </summary>
     Private Sub KryptonCheckBox5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonCheckBox5.CheckedChanged
 
@@ -607,6 +607,8 @@ Partial Public Class MainForm
             Me.KryptonTextBox8.Enabled = True
             Me.KryptonTextBox9.Enabled = True
             Me.KryptonTextBox10.Enabled = True
+            Me.KryptonCheckBox1.Enabled = True
+            Me.KryptonCheckBox2.Enabled = True
 
         End If
 

@@ -329,6 +329,7 @@ Public Class clsWebUpdate
                 System.Windows.Forms.Application.DoEvents()
 
             Loop While bytesRead <> 0
+            FileDownloadComplete(frmWebUdt)
 
             rs.Close()
             rs = Nothing

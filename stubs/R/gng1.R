@@ -58,6 +58,8 @@ cat("Dataset:", dataset, "\n")
 cat("Rows:", nrow(data), " Columns:", ncol(data), "\n")
 print(summary(data))
 
+for (i in 1:3) logline("Step ", i, " of 3 on ", ncol(data), " columns")
+
 if (has("readparsetup")) {
   setup <- readLines(opt$parms, warn = FALSE)
   cat("Parameters setup read from", opt$parms, ":", length(setup), "lines\n")
