@@ -17,6 +17,26 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub Start_AsksForRScriptWhenNoEngineIsFound()
+        Dim strAppData As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
+        Dim strEngine As String = Path.Combine(strAppData, "Programs/R/R-stub/bin/x64/RScript.exe")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", UI.NewFolder())
+        Try
+            UI.Run(Sub()
+                       Using user As New User("OK", strEngine)
+                           Using form As New GnG1.MainForm
+                               form.Show()
+                               Assert.Equal("No R engine was found. Please select the location of RScript.EXE.", user.Messages(0))
+                               Assert.Equal(strEngine, form.KryptonComboBox1.Text)
+                           End Using
+                       End Using
+                   End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", strAppData)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Start_OpensTheProjectNamedOnTheCommandLine()
         Dim strProject As String = Path.Combine(UI.NewFolder(), "trial.GnG1")
         File.WriteAllText(strProject, "<Info><GnG1_n>4</GnG1_n></Info>")
