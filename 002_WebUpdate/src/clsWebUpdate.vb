@@ -24,6 +24,7 @@ Public Class clsWebUpdate
     Private webappminor As Int32 = 0
     Private webappbuild As Int32 = 0
     Private webapprevision As Int32 = 0
+    Private webapphash As String = String.Empty
     Private tempfilename As String = String.Empty
 
     Public Property blnError() As Boolean
@@ -163,10 +164,10 @@ Public Class clsWebUpdate
 
             Dim i As Int32
 
-            Dim webclient As WebClient = New WebClient()
-            Dim webreader As StreamReader = New StreamReader(webclient.OpenRead(_url & _updatefile))
-            Dim webdata As String = webreader.ReadToEnd()
-            webreader.Close()
+            Dim webdata As String
+            Using webclient As WebClient = New WebClient(), webreader As StreamReader = New StreamReader(webclient.OpenRead(_url & _updatefile))
+                webdata = webreader.ReadToEnd()
+            End Using
 
             If webdata = "" Then
                 Return updateFound
@@ -214,6 +215,11 @@ Public Class clsWebUpdate
                         End If
                     End If
 
+                    ' The third field is the SHA-256 of the setup file, checked before it is run
+                    If UBound(arrupdatedetails) + 1 >= 3 Then
+                        webapphash = arrupdatedetails(2).Trim
+                    End If
+
                     If webappmajor > _appmajor Then
                         updateFound = True
                         Exit For
@@ -259,8 +265,10 @@ Public Class clsWebUpdate
 
             Dim webclient As WebClient = New WebClient()
             tempfilename = My.Computer.FileSystem.GetTempFileName()
+            File.Delete(tempfilename)
             tempfilename = Path.GetFullPath(tempfilename) & "autoupdate.exe"
             webclient.DownloadFile(_url & _setupfilename, tempfilename)
+            _downloadedfile = tempfilename
             installfile = True
 
         Catch ex As Exception
@@ -285,6 +293,8 @@ Public Class clsWebUpdate
         Dim codeuptodate As Boolean = False
         Dim frmWebUdt As New frmWebUpdate
         Dim wrtUdtFile As FileStream = Nothing
+        Dim response As WebResponse = Nothing
+        Dim rs As Stream = Nothing
 
         ' Set labels in Progress Form
         frmWebUdt.Label1.Text = _appdescription
@@ -297,22 +307,23 @@ Public Class clsWebUpdate
         Try
 
             tempfilename = My.Computer.FileSystem.GetTempFileName
-            ' Change name to actual setup app after creating even if file name extension is tmp
+            File.Delete(tempfilename)
+            ' Only the folder of the temporary file is used: the download takes the setup's name
             tempfilename = System.IO.Path.GetDirectoryName(tempfilename) & "\" & System.IO.Path.GetFileNameWithoutExtension(_setupfilename) & "_" & Convert.ToInt32(webappmajor).ToString & "-" & Convert.ToInt32(webappminor).ToString & "-" & Convert.ToInt32(webappbuild).ToString & "-" & Convert.ToInt32(webapprevision).ToString & System.IO.Path.GetExtension(_setupfilename)
 
             wrtUdtFile = New FileStream(tempfilename, FileMode.Create, FileAccess.Write)
             Dim request As WebRequest = System.Net.WebRequest.Create(_url & _setupfilename)
-            Dim response As WebResponse = request.GetResponse()
+            response = request.GetResponse()
 
             FileDownloadSizeObtained(response.ContentLength, frmWebUdt)
 
-            Dim rs As Stream = response.GetResponseStream()
+            rs = response.GetResponseStream()
 
             Do
                 bytesRead = rs.Read(buffer, 0, 1024)
                 wrtUdtFile.Write(buffer, 0, bytesRead)
                 totalBytesRead += bytesRead
-                If response.ContentLength < totalBytesRead Then
+                If response.ContentLength >= 0 And response.ContentLength < totalBytesRead Then
                     AmountDownloadedChanged(response.ContentLength, frmWebUdt)
                 Else
                     AmountDownloadedChanged(totalBytesRead, frmWebUdt)
@@ -356,13 +367,19 @@ Public Class clsWebUpdate
                 frmWebUdt.Refresh()
                 Dim result As Boolean = False
                 result = InstallUpdate()
+                codeuptodate = result
             End If
 
         Catch ex As Exception
 
+            If Not rs Is Nothing Then rs.Close()
+            If Not response Is Nothing Then response.Close()
+
+            ' A download that did not finish is not kept
             If Not wrtUdtFile Is Nothing Then
                 wrtUdtFile.Close()
                 wrtUdtFile = Nothing
+                File.Delete(tempfilename)
             End If
 
             If Not frmWebUdt Is Nothing Then
@@ -395,6 +412,12 @@ Public Class clsWebUpdate
         Dim exefilename As String = ""
 
         Try
+
+            Using sha As System.Security.Cryptography.SHA256 = System.Security.Cryptography.SHA256.Create(), fs As FileStream = File.OpenRead(_downloadedfile)
+                If Not String.Equals(BitConverter.ToString(sha.ComputeHash(fs)).Replace("-", ""), webapphash, StringComparison.OrdinalIgnoreCase) Then
+                    Throw New InvalidDataException("The downloaded file does not match the update list.")
+                End If
+            End Using
 
             exefilename = ExtractArchive(_downloadedfile, Path.GetDirectoryName(tempfilename))
 
@@ -452,6 +475,7 @@ Public Class clsWebUpdate
                 End If
 
             Next
+            zf.Close()
 
         Catch ex As Exception
             installname = ""
@@ -470,15 +494,20 @@ Public Class clsWebUpdate
     '' Download function methods
     Private Sub FileDownloadSizeObtained(ByVal iFileSize As Long, ByRef frm As frmWebUpdate)
         frm.ProgressBar1.Value = 0
-        frm.ProgressBar1.Maximum = Convert.ToInt32(iFileSize)
+        ' A server that sends no size gives -1: the bar then runs as a marquee
+        If iFileSize < 0 Then frm.ProgressBar1.Style = ProgressBarStyle.Marquee Else frm.ProgressBar1.Maximum = Convert.ToInt32(iFileSize)
         frm.ProgressBar1.Refresh()
         frm.Refresh()
     End Sub
 
     Private Sub AmountDownloadedChanged(ByVal iNewProgress As Long, ByVal frm As frmWebUpdate)
-        frm.ProgressBar1.Value = Convert.ToInt32(iNewProgress)
-        frm.ProgressBar1.Refresh()
-        frm.KryptonLabel2.Text = FormatFileSize(iNewProgress) & " of " & FormatFileSize(frm.ProgressBar1.Maximum) & " downloaded"
+        If frm.ProgressBar1.Style = ProgressBarStyle.Marquee Then
+            frm.KryptonLabel2.Text = FormatFileSize(iNewProgress) & " downloaded"
+        Else
+            frm.ProgressBar1.Value = Convert.ToInt32(iNewProgress)
+            frm.ProgressBar1.Refresh()
+            frm.KryptonLabel2.Text = FormatFileSize(iNewProgress) & " of " & FormatFileSize(frm.ProgressBar1.Maximum) & " downloaded"
+        End If
         frm.KryptonLabel2.Refresh()
         frm.Refresh()
     End Sub

@@ -9,6 +9,10 @@ Public Class C1ZipFile
     Public Sub Open(ByVal fileName As String)
         _Entries = New C1ZipEntryCollection(fileName)
     End Sub
+
+    ''' <summary>Nothing stays open here: each call above opens and closes the archive itself.</summary>
+    Public Sub Close()
+    End Sub
 End Class
 
 Public Class C1ZipEntry

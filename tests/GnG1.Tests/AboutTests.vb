@@ -51,6 +51,7 @@ Public Class AboutTests
                            Using archive As Compression.ZipArchive = Compression.ZipFile.Open(strZip, Compression.ZipArchiveMode.Create)
                                Compression.ZipFileExtensions.CreateEntryFromFile(archive, "gng1_setup.exe", "gng1_setup.exe")
                            End Using
+                           File.WriteAllText(strUpdate, "gng1,1.0.0.1," & BitConverter.ToString(Security.Cryptography.SHA256.Create().ComputeHash(File.ReadAllBytes(strZip))).Replace("-", "") & ";")
                            about.KryptonButton5.PerformClick()
                        End Sub, "OK", "Yes", "OK", "Yes", "No")
                    Assert.Equal("The current version is the latest version", messages(0))

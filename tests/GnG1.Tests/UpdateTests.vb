@@ -68,6 +68,37 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
+    Public Sub Download_TakesAServerThatSendsNoSize()
+        Dim updater As clsWebUpdate = NewUpdater("gng1,1.2.3.5;")
+        Dim bytes As Byte() = File.ReadAllBytes(ServeZip(updater, "gng1_setup.exe"))
+        Using listener As New Net.HttpListener()
+            listener.Prefixes.Add("http://127.0.0.1:18766/")
+            listener.Start()
+            listener.BeginGetContext(Sub(result)
+                                         Dim response As Net.HttpListenerResponse = listener.EndGetContext(result).Response
+                                         response.SendChunked = True
+                                         response.OutputStream.Write(bytes, 0, bytes.Length)
+                                         response.Close()
+                                     End Sub, Nothing)
+            updater.url = "http://127.0.0.1:18766/"
+            UI.Run(Sub() Assert.True(updater.DownloadUpdate_Progress(), updater.strErrorMsg))
+        End Using
+        Assert.Equal(bytes, File.ReadAllBytes(updater.downloadedfile))
+    End Sub
+
+    <Fact>
+    Public Sub Install_RunsOnlyASetupThatMatchesTheUpdateList()
+        Dim updater As clsWebUpdate = NewUpdater("gng1,1.2.3.5," & New String("0"c, 64) & ";")
+        ServeZip(updater, "gng1_setup.exe")
+        updater.installit = True
+        UI.Run(Sub()
+                   Assert.True(updater.CheckUpdate())
+                   Assert.False(updater.DownloadUpdate_Progress())
+               End Sub)
+        Assert.EndsWith("The downloaded file does not match the update list.", updater.strErrorMsg)
+    End Sub
+
+    <Fact>
     Public Sub FormatFileSize_PicksTheUnit()
         Dim updater As New clsWebUpdate
         Assert.Equal("1000 bytes", updater.FormatFileSize(1000))
