@@ -377,8 +377,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub KryptonButton3_Click(sender As Object, e As System.EventArgs) Handles KryptonButton3.Click
-        ' If no process is held, the first member access below throws. The empty Catch then ends
-        ' the handler and nothing happens.
+        ' If no process is held, the first member access below throws. The Catch then shows the
+        ' error.
         Dim Process As Process = LaunchedProcess
 
         Try
@@ -411,6 +411,7 @@ Partial Public Class MainForm
             End If
 
         Catch ex As Exception
+            MessageBox.Show("The following error(s) occurred:" & Environment.NewLine & Environment.NewLine & ex.Message, "GnG1 Models", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
     End Sub

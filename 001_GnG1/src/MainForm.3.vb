@@ -104,6 +104,7 @@ Partial Public Class MainForm
                                 ' strFilename and strWorkDirectory keep their earlier values.
                                 If File.Exists(strInnerText) Then
                                     Me.KryptonTextBox1.Text = strInnerText
+                                    KryptonTextBox1.ForeColor = Color.Black
                                     ' The dataset's folder becomes the starting folder for later
                                     ' open and save dialogs.
                                     strWorkDirectory = Path.GetDirectoryName(Me.KryptonTextBox1.Text)
@@ -117,6 +118,7 @@ Partial Public Class MainForm
                                 ' A missing parameter file leaves strParmsFilename unchanged.
                                 If File.Exists(strInnerText) Then
                                     Me.KryptonTextBox2.Text = strInnerText
+                                    KryptonTextBox2.ForeColor = Color.Black
                                     strParmsFilename = Me.KryptonTextBox2.Text
                                 Else
                                     KryptonTextBox2.Text = strInnerText & " (NOT FOUND)"
@@ -308,12 +310,13 @@ Partial Public Class MainForm
         myRoot = myXMLDoc.CreateElement("Info")
         myXMLDoc.InsertAfter(myRoot, myDeclaration)
 
+        ' A path flagged on load as not found is saved without the flag.
         myNewNode = myXMLDoc.CreateElement("Dataset_filename")
-        myNewNode.InnerText = Me.KryptonTextBox1.Text
+        myNewNode.InnerText = Me.KryptonTextBox1.Text.Replace(" (NOT FOUND)", "")
         myRoot.AppendChild(myNewNode)
 
         myNewNode = myXMLDoc.CreateElement("Parm_filename")
-        myNewNode.InnerText = Me.KryptonTextBox2.Text
+        myNewNode.InnerText = Me.KryptonTextBox2.Text.Replace(" (NOT FOUND)", "")
         myRoot.AppendChild(myNewNode)
 
         myNewNode = myXMLDoc.CreateElement("Read_setup")

@@ -266,7 +266,9 @@ Partial Public Class MainForm
                 End With
 
                 ' DoEvents keeps the form painting and clickable while R runs. Output and error
-                ' are read only after exit.
+                ' are read while R runs, so a full pipe never holds R back.
+                Dim taskOutput As Threading.Tasks.Task(Of String) = ReadStandardOutput.ReadToEndAsync()
+                Dim taskError As Threading.Tasks.Task(Of String) = ReadStandardError.ReadToEndAsync()
                 Do While Not Proc1.HasExited
                     System.Windows.Forms.Application.DoEvents()
                 Loop
@@ -278,7 +280,7 @@ Partial Public Class MainForm
                     .SendToBack()
                 End With
 
-                OutputRead = ReadStandardOutput.ReadToEnd()
+                OutputRead = taskOutput.Result
                 Dim Lines() As String
 
                 ' Output is split on line feeds only, so Windows line ends leave a trailing
@@ -304,7 +306,7 @@ Partial Public Class MainForm
                     End If
                 End If
 
-                ErrorRead = ReadStandardError.ReadToEnd()
+                ErrorRead = taskError.Result
 
                 Dim ErrLines() As String
                 ErrLines = Split(ErrorRead, vbLf)
@@ -411,11 +413,21 @@ Partial Public Class MainForm
 
             Proc1.Close()
             Proc1 = Nothing
+            LaunchedProcess = Nothing
 
         Catch ex As Exception
 
             MessageBox.Show("The following error(s) occurred:" & Environment.NewLine & Environment.NewLine & ex.Message, "GnG1 Models", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Me.KryptonLabel10.Visible = False
+            ' The form is given back as it was before the run; Stop stays as it is, for an R that
+            ' still runs.
+            Me.Timer2.Stop()
+            Me.Cursor = Cursors.Default
+            Me.KryptonButton2.Enabled = True
+            Me.KryptonButton5.Enabled = True
+            Me.KryptonButton4.Enabled = True
+            Me.KryptonButton1.Enabled = True
+            Me.KryptonComboBox1.Enabled = True
             Exit Sub
 
         End Try

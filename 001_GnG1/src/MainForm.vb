@@ -119,9 +119,9 @@ Partial Public Class MainForm
         Dim Frm2 As New frmEditor
         Frm2.TextBox2.Text = strFilename
         Frm2.Text = "Editor - " & Path.GetFileName(strFilename)
-        ' Show is modeless and returns at once. Setting Frm2 to Nothing afterwards does not close
-        ' the editor.
-        Frm2.Show()
+        ' ShowDialog returns when the editor closes, so a new path saved in it is taken over
+        ' below.
+        Frm2.ShowDialog()
         'open output file for editing
         strTempFilename = strFilename
         ' strFilename and the text box change only when the editor holds a different path that
@@ -151,7 +151,7 @@ Partial Public Class MainForm
         Dim Frm2 As New frmEditor
         Frm2.TextBox2.Text = strParmsFilename
         Frm2.Text = "Editor - " & Path.GetFileName(strParmsFilename)
-        Frm2.Show()
+        Frm2.ShowDialog()
         'open output file for editing
         Dim strTempFilenameScenario As String = strParmsFilename
         If strTempFilenameScenario <> Frm2.TextBox2.Text Then
@@ -273,6 +273,7 @@ Partial Public Class MainForm
         ' giving a height of 483 and a width of 699.
         strScale144X = grx.DpiX / 144
         strScale144Y = grx.DpiY / 144
+        grx.Dispose()
 
         Me.Cursor = Cursors.WaitCursor
         Me.Height = CInt(724 * strScale144Y)

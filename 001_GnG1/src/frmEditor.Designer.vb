@@ -33,7 +33,6 @@ Partial Class frmEditor
         '
         Me.TextBox2.Dock = System.Windows.Forms.DockStyle.Top
         Me.TextBox2.Name = "TextBox2"
-        Me.TextBox2.ReadOnly = True
         Me.TextBox2.TabIndex = 1
         '
         'KryptonButton1

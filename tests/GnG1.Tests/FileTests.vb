@@ -7,19 +7,29 @@ Public Class FileTests
         Dim strSecond As String = Path.Combine(strFolder, "second.xml")
         File.WriteAllText(strFirst, "one")
         File.WriteAllText(strSecond, "two")
+        Dim strThird As String = Path.Combine(strFolder, "third.xml")
+        Dim strShown As String = Nothing
         UI.Run(Sub()
                    Using form As GnG1.MainForm = UI.OpenMainForm(), user As New User(strFirst)
                        browse(form).PerformClick()
                        Assert.Equal(strFirst, box(form).Text)
                        UI.Drop(box(form), strSecond)
                        Assert.Equal(strSecond, box(form).Text)
+                       UI.When(Function() Application.OpenForms.OfType(Of GnG1.frmEditor).Any(),
+                               Sub()
+                                   Dim editor As GnG1.frmEditor = Application.OpenForms.OfType(Of GnG1.frmEditor).Last()
+                                   strShown = editor.TextBox1.Text
+                                   editor.TextBox1.Text = "two, edited"
+                                   editor.KryptonButton1.PerformClick()
+                                   editor.TextBox2.Text = strThird
+                                   editor.KryptonButton1.PerformClick()
+                                   editor.Close()
+                               End Sub)
                        edit(form).PerformClick()
-                       Dim editor As GnG1.frmEditor = Application.OpenForms.OfType(Of GnG1.frmEditor).Last()
-                       Assert.Equal("two", editor.TextBox1.Text)
-                       editor.TextBox1.Text = "two, edited"
-                       editor.KryptonButton1.PerformClick()
-                       editor.Close()
+                       Assert.Equal("two", strShown)
                        Assert.Equal("two, edited", File.ReadAllText(strSecond))
+                       Assert.Equal("two, edited", File.ReadAllText(strThird))
+                       Assert.Equal(strThird, box(form).Text)
                    End Using
                End Sub)
     End Sub

@@ -63,7 +63,7 @@ Public Class ProjectTests
         File.WriteAllText(strProject, "<?xml version=""1.0""?><Info><Dataset_filename>/nowhere/data.csv</Dataset_filename><Parm_filename>/nowhere/parms.xml</Parm_filename>" &
                           "<Initial_profile>3</Initial_profile><Read_setup>maybe</Read_setup><GnG1_n>8</GnG1_n></Info>")
         UI.Run(Sub()
-                   Using form As GnG1.MainForm = UI.OpenMainForm(), user As New User()
+                   Using form As GnG1.MainForm = UI.OpenMainForm(), user As New User("OK", "Yes")
                        UI.Drop(form, strProject)
                        Assert.Equal("/nowhere/data.csv (NOT FOUND)", form.KryptonTextBox1.Text)
                        Assert.Equal(Drawing.Color.Red, form.KryptonTextBox1.ForeColor)
@@ -72,6 +72,9 @@ Public Class ProjectTests
                        Assert.Equal("3", form.KryptonTextBox3.Text)
                        Assert.StartsWith("The following error(s) occurred:", user.Messages.Single())
                        Assert.Equal("", form.KryptonTextBox6.Text)
+                       form.KryptonButton5.PerformClick()
+                       Assert.Contains("<Dataset_filename>/nowhere/data.csv</Dataset_filename>", File.ReadAllText(strProject))
+                       Assert.Contains("<Parm_filename>/nowhere/parms.xml</Parm_filename>", File.ReadAllText(strProject))
                    End Using
                End Sub)
     End Sub

@@ -11,7 +11,7 @@ Public Class RunTests
     Public Sub Run_StartsRWithTheOptionsAndReportsTheQuitCode()
         Dim strData As String = NewDataset()
         UI.Run(Sub()
-                   Using form As GnG1.MainForm = UI.OpenMainForm(), user As New User("OK")
+                   Using form As GnG1.MainForm = UI.OpenMainForm(), user As New User("OK", "No")
                        UI.Drop(form.KryptonTextBox1, strData)
                        UI.Drop(form.KryptonTextBox2, Path.Combine(Path.GetDirectoryName(strData), "parms.xml"))
                        form.KryptonCheckBox14.Checked = True
@@ -22,6 +22,8 @@ Public Class RunTests
                        Assert.Contains("stand-in model script", strReport)
                        Assert.True(File.Exists(strData & "_results/data_out.txt"))
                        Assert.Contains(Application.OpenForms.OfType(Of GnG1.frmEditor), Function(f) f.TextBox2.Text = strData & "_results\warnings.txt")
+                       form.KryptonButton1.PerformClick()
+                       Assert.Equal("Do you want to exit GnG1?", user.Messages.Last())
                    End Using
                End Sub)
     End Sub
@@ -82,6 +84,42 @@ Public Class RunTests
                        form.KryptonTextBox1.Text = strData & ".missing"
                        form.KryptonButton4.PerformClick()
                        Assert.Matches("Quit code: Data file not found$", user.Messages.Last())
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Run_ReadsALongOutputWhileRRuns()
+        Dim strData As String = NewDataset()
+        Dim strRow As String = String.Join(",", Enumerable.Range(1, 2000))
+        File.WriteAllText(strData, strRow & vbLf & strRow & vbLf & strRow & vbLf)
+        UI.Run(Sub()
+                   Using form As GnG1.MainForm = UI.OpenMainForm(), user As New User()
+                       UI.Drop(form.KryptonTextBox1, strData)
+                       UI.Drop(form.KryptonTextBox2, Path.Combine(Path.GetDirectoryName(strData), "parms.xml"))
+                       Dim stopAt As Date = Now.AddSeconds(90)
+                       UI.When(Function() Now > stopAt, AddressOf form.KryptonButton3.PerformClick)
+                       form.KryptonButton4.PerformClick()
+                       Assert.Matches("Quit code: Quit sucessfully$", user.Messages.Last())
+                   End Using
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Run_GivesTheFormBackAfterAnError()
+        Dim strData As String = NewDataset()
+        UI.Run(Sub()
+                   ' Here Mono refuses to open the dataset in its associated program while R runs.
+                   Using form As GnG1.MainForm = UI.OpenMainForm(), user As New User()
+                       UI.Drop(form.KryptonTextBox1, strData)
+                       UI.Drop(form.KryptonTextBox2, Path.Combine(Path.GetDirectoryName(strData), "parms.xml"))
+                       form.KryptonNumericUpDown1.Value = 1
+                       UI.When(Function() form.TextBox7.Text.Contains("Dataset read"), AddressOf form.KryptonButton11.PerformClick)
+                       form.KryptonButton4.PerformClick()
+                       Assert.StartsWith("The following error(s) occurred:", user.Messages.Last())
+                       Assert.True(form.KryptonButton4.Enabled)
+                       Assert.Equal(Cursors.Default, form.Cursor)
+                       form.KryptonButton3.PerformClick()
                    End Using
                End Sub)
     End Sub
