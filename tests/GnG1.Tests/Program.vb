@@ -18,8 +18,7 @@ Module Program
                                              intSkipped = info.TestsSkipped
                                              finished.Set()
                                          End Sub
-            ' GNG1_TESTS names one test class to run alone.
-            runner.Start(typeName:=Environment.GetEnvironmentVariable("GNG1_TESTS"), parallel:=False)
+            runner.Start(parallel:=False)
             finished.WaitOne()
             ' The runner reports completion before its own worker is done.
             Do While runner.Status <> AssemblyRunnerStatus.Idle
