@@ -256,7 +256,7 @@ Partial Public Class MainForm
 
 #End Region
 
-#Region "Form1"
+#Region "Files, options and the running process"
     Private Sub KryptonTextBox1_DragDrop(sender As Object, e As DragEventArgs) Handles KryptonTextBox1.DragDrop
         ' Only the first dropped file is used and any others are ignored. The work directory
         ' always follows the input file.
