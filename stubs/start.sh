@@ -6,9 +6,9 @@
 set -e
 root=$(cd "$(dirname "$0")/.." && pwd)
 port=${GNG1_UPDATE_PORT:-8765}
-dotnet build "$root/001_GnG1/src/GnG1.vbproj" -c Release -nologo -v q
+dotnet build "$root/GnG1/GnG1.vbproj" -c Release -nologo -v q
 dotnet build "$root/stubs/Setup/gng1_setup.vbproj" -c Release -nologo -v q
-bin=$root/001_GnG1/src/bin/Release/net48
+bin=$root/GnG1/bin/Release/net48
 printf '<appSettings>\n  <add key="UpdateUrl" value="http://127.0.0.1:%s/" />\n</appSettings>\n' "$port" > "$bin/UpdateUrl.config"
 python3 -m http.server "$port" --bind 127.0.0.1 --directory "$root/stubs/Setup/bin/Release/net48/update" >/dev/null 2>&1 &
 server=$!
