@@ -250,21 +250,21 @@ Partial Public Class MainForm
     Private Sub KryptonButton5_Click(ByVal sender As Object, ByVal e As EventArgs) Handles KryptonButton5.Click
 
         ' Stays 0 when no file exists, which matches neither Yes nor No.
-        Dim g_response As Integer
+        Dim intResponse As Integer
         ' File.Exists returns False for an unset or empty path, so the first save always shows the
         ' dialog.
         If File.Exists(strGnG1Filename) Then
 
-            g_response = MessageBox.Show("File '" & strGnG1Filename & "' already exists. Overwrite?", "GnG1 Models", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
+            intResponse = MessageBox.Show("File '" & strGnG1Filename & "' already exists. Overwrite?", "GnG1 Models", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question)
 
-            If g_response = DialogResult.Cancel Then
+            If intResponse = DialogResult.Cancel Then
                 Exit Sub
             End If
         End If
 
         ' Reached when the file is missing or after No. After Yes the existing path is reused
         ' without a dialog.
-        If Not File.Exists(strGnG1Filename) Or g_response = DialogResult.No Then
+        If Not File.Exists(strGnG1Filename) Or intResponse = DialogResult.No Then
 
             With SaveFileDialog1
                 .FileName = ""

@@ -32,9 +32,9 @@ Partial Public Class MainForm
 
 #Region "R Script and R Library"
     Private Sub getREngines(ByRef SplashScreen As frmSplash)
-        Dim strREngineDefault1 As String = GetProgramFilesX86Directory()
-        Dim strREngineDefault2 As String = GetProgramFilesX64Directory()
-        Dim strREngineDefault3 As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
+        Dim strProgramFilesX86 As String = GetProgramFilesX86Directory()
+        Dim strProgramFilesX64 As String = GetProgramFilesX64Directory()
+        Dim strLocalAppData As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData)
 
         ' This holds the splash text as it was before the scan. Every update writes this saved
         ' text plus the current count, so the count replaces itself instead of piling up. For
@@ -75,16 +75,16 @@ Partial Public Class MainForm
             Dim strInstallFolderX64 As String = String.Empty
             Dim strInstallFolder As String = String.Empty
 
-            If My.Computer.FileSystem.DirectoryExists(strREngineDefault1 & "\R\") = True Then
-                colFolders = My.Computer.FileSystem.GetDirectories(strREngineDefault1 & "\R\")
+            If My.Computer.FileSystem.DirectoryExists(strProgramFilesX86 & "\R\") = True Then
+                colFolders = My.Computer.FileSystem.GetDirectories(strProgramFilesX86 & "\R\")
 
-                For Z1 As Integer = 0 To colFolders.Count - 1
-                    strInstallFolderX86 = colFolders.Item(Z1) & "\bin\i386\"
+                For intFolder As Integer = 0 To colFolders.Count - 1
+                    strInstallFolderX86 = colFolders.Item(intFolder) & "\bin\i386\"
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX86) Then
                         colFiles = My.Computer.FileSystem.GetFiles(strInstallFolderX86, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                        For Z2 As Integer = 0 To colFiles.Count - 1
-                            KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                        For intFile As Integer = 0 To colFiles.Count - 1
+                            KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                         Next
 
                         If IsNothing(SplashScreen) = False Then
@@ -95,12 +95,12 @@ Partial Public Class MainForm
                         End If
                     End If
 
-                    strInstallFolderX64 = colFolders.Item(Z1) & "\bin\x64\"
+                    strInstallFolderX64 = colFolders.Item(intFolder) & "\bin\x64\"
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX64) Then
                         colFiles = My.Computer.FileSystem.GetFiles(strInstallFolderX64, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                        For Z2 As Integer = 0 To colFiles.Count - 1
-                            KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                        For intFile As Integer = 0 To colFiles.Count - 1
+                            KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                         Next
 
                         If IsNothing(SplashScreen) = False Then
@@ -115,12 +115,12 @@ Partial Public Class MainForm
                     ' nor bin\x64. That way a version with architecture folders is not listed a
                     ' third time from bin.
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX86) = False And My.Computer.FileSystem.DirectoryExists(strInstallFolderX64) = False Then
-                        strInstallFolder = colFolders.Item(Z1) & "\bin\"
+                        strInstallFolder = colFolders.Item(intFolder) & "\bin\"
                         If My.Computer.FileSystem.DirectoryExists(strInstallFolder) Then
                             colFiles = My.Computer.FileSystem.GetFiles(strInstallFolder, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                            For Z2 As Integer = 0 To colFiles.Count - 1
-                                KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                            For intFile As Integer = 0 To colFiles.Count - 1
+                                KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                             Next
 
                             If IsNothing(SplashScreen) = False Then
@@ -134,16 +134,16 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If My.Computer.FileSystem.DirectoryExists(strREngineDefault2 & "\R\") = True Then
-                colFolders = My.Computer.FileSystem.GetDirectories(strREngineDefault2 & "\R\")
+            If My.Computer.FileSystem.DirectoryExists(strProgramFilesX64 & "\R\") = True Then
+                colFolders = My.Computer.FileSystem.GetDirectories(strProgramFilesX64 & "\R\")
 
-                For Z1 As Integer = 0 To colFolders.Count - 1
-                    strInstallFolderX86 = colFolders.Item(Z1) & "\bin\i386\"
+                For intFolder As Integer = 0 To colFolders.Count - 1
+                    strInstallFolderX86 = colFolders.Item(intFolder) & "\bin\i386\"
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX86) Then
                         colFiles = My.Computer.FileSystem.GetFiles(strInstallFolderX86, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                        For Z2 As Integer = 0 To colFiles.Count - 1
-                            KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                        For intFile As Integer = 0 To colFiles.Count - 1
+                            KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                         Next
 
                         If IsNothing(SplashScreen) = False Then
@@ -154,12 +154,12 @@ Partial Public Class MainForm
                         End If
                     End If
 
-                    strInstallFolderX64 = colFolders.Item(Z1) & "\bin\x64\"
+                    strInstallFolderX64 = colFolders.Item(intFolder) & "\bin\x64\"
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX64) Then
                         colFiles = My.Computer.FileSystem.GetFiles(strInstallFolderX64, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                        For Z2 As Integer = 0 To colFiles.Count - 1
-                            KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                        For intFile As Integer = 0 To colFiles.Count - 1
+                            KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                         Next
 
                         If IsNothing(SplashScreen) = False Then
@@ -171,12 +171,12 @@ Partial Public Class MainForm
                     End If
 
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX86) = False And My.Computer.FileSystem.DirectoryExists(strInstallFolderX64) = False Then
-                        strInstallFolder = colFolders.Item(Z1) & "\bin\"
+                        strInstallFolder = colFolders.Item(intFolder) & "\bin\"
                         If My.Computer.FileSystem.DirectoryExists(strInstallFolder) Then
                             colFiles = My.Computer.FileSystem.GetFiles(strInstallFolder, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                            For Z2 As Integer = 0 To colFiles.Count - 1
-                                KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                            For intFile As Integer = 0 To colFiles.Count - 1
+                                KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                             Next
 
                             If IsNothing(SplashScreen) = False Then
@@ -190,16 +190,16 @@ Partial Public Class MainForm
                 Next
             End If
 
-            If My.Computer.FileSystem.DirectoryExists(strREngineDefault3 & "\Programs\R\") = True Then
-                colFolders = My.Computer.FileSystem.GetDirectories(strREngineDefault3 & "\Programs\R\")
+            If My.Computer.FileSystem.DirectoryExists(strLocalAppData & "\Programs\R\") = True Then
+                colFolders = My.Computer.FileSystem.GetDirectories(strLocalAppData & "\Programs\R\")
 
-                For Z1 As Integer = 0 To colFolders.Count - 1
-                    strInstallFolderX86 = colFolders.Item(Z1) & "\bin\i386\"
+                For intFolder As Integer = 0 To colFolders.Count - 1
+                    strInstallFolderX86 = colFolders.Item(intFolder) & "\bin\i386\"
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX86) Then
                         colFiles = My.Computer.FileSystem.GetFiles(strInstallFolderX86, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                        For Z2 As Integer = 0 To colFiles.Count - 1
-                            KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                        For intFile As Integer = 0 To colFiles.Count - 1
+                            KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                         Next
 
                         If IsNothing(SplashScreen) = False Then
@@ -210,12 +210,12 @@ Partial Public Class MainForm
                         End If
                     End If
 
-                    strInstallFolderX64 = colFolders.Item(Z1) & "\bin\x64\"
+                    strInstallFolderX64 = colFolders.Item(intFolder) & "\bin\x64\"
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX64) Then
                         colFiles = My.Computer.FileSystem.GetFiles(strInstallFolderX64, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                        For Z2 As Integer = 0 To colFiles.Count - 1
-                            KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                        For intFile As Integer = 0 To colFiles.Count - 1
+                            KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                         Next
 
                         If IsNothing(SplashScreen) = False Then
@@ -227,12 +227,12 @@ Partial Public Class MainForm
                     End If
 
                     If My.Computer.FileSystem.DirectoryExists(strInstallFolderX86) = False And My.Computer.FileSystem.DirectoryExists(strInstallFolderX64) = False Then
-                        strInstallFolder = colFolders.Item(Z1) & "\bin\"
+                        strInstallFolder = colFolders.Item(intFolder) & "\bin\"
                         If My.Computer.FileSystem.DirectoryExists(strInstallFolder) Then
                             colFiles = My.Computer.FileSystem.GetFiles(strInstallFolder, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "RScript.exe")
 
-                            For Z2 As Integer = 0 To colFiles.Count - 1
-                                KryptonComboBox1.Items.Add(colFiles.Item(Z2))
+                            For intFile As Integer = 0 To colFiles.Count - 1
+                                KryptonComboBox1.Items.Add(colFiles.Item(intFile))
                             Next
 
                             If IsNothing(SplashScreen) = False Then

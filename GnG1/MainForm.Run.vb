@@ -642,13 +642,13 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub KryptonComboBox2_DragDrop(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles KryptonComboBox2.DragDrop
 
-        Dim File As String
-        File = e.Data.GetData(DataFormats.FileDrop)(0)
+        Dim strScriptFilename As String
+        strScriptFilename = e.Data.GetData(DataFormats.FileDrop)(0)
 
         With Me.KryptonComboBox2
 
-            .Items.Add(File)
-            .Text = File
+            .Items.Add(strScriptFilename)
+            .Text = strScriptFilename
 
         End With
 

@@ -116,23 +116,23 @@ Partial Public Class MainForm
         If File.Exists(strFilename) = False Then
             Exit Sub
         End If
-        Dim Frm2 As New frmEditor
-        Frm2.TextBox2.Text = strFilename
-        Frm2.Text = "Editor - " & Path.GetFileName(strFilename)
+        Dim myEditor As New frmEditor
+        myEditor.TextBox2.Text = strFilename
+        myEditor.Text = "Editor - " & Path.GetFileName(strFilename)
         ' ShowDialog returns when the editor closes, so a new path saved in it is taken over
         ' below.
-        Frm2.ShowDialog()
+        myEditor.ShowDialog()
         'open output file for editing
         strTempFilename = strFilename
         ' strFilename and the text box change only when the editor holds a different path that
         ' exists on disk.
-        If strTempFilename <> Frm2.TextBox2.Text Then
-            If File.Exists(Frm2.TextBox2.Text) Then
-                strFilename = Frm2.TextBox2.Text
+        If strTempFilename <> myEditor.TextBox2.Text Then
+            If File.Exists(myEditor.TextBox2.Text) Then
+                strFilename = myEditor.TextBox2.Text
                 KryptonTextBox1.Text = strFilename
             End If
         End If
-        Frm2 = Nothing
+        myEditor = Nothing
     End Sub
 
     Private Sub KryptonButton11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonButton11.Click
@@ -148,19 +148,19 @@ Partial Public Class MainForm
         If File.Exists(strParmsFilename) = False Then
             Exit Sub
         End If
-        Dim Frm2 As New frmEditor
-        Frm2.TextBox2.Text = strParmsFilename
-        Frm2.Text = "Editor - " & Path.GetFileName(strParmsFilename)
-        Frm2.ShowDialog()
+        Dim myEditor As New frmEditor
+        myEditor.TextBox2.Text = strParmsFilename
+        myEditor.Text = "Editor - " & Path.GetFileName(strParmsFilename)
+        myEditor.ShowDialog()
         'open output file for editing
         Dim strTempFilenameScenario As String = strParmsFilename
-        If strTempFilenameScenario <> Frm2.TextBox2.Text Then
-            If File.Exists(Frm2.TextBox2.Text) Then
-                strParmsFilename = Frm2.TextBox2.Text
+        If strTempFilenameScenario <> myEditor.TextBox2.Text Then
+            If File.Exists(myEditor.TextBox2.Text) Then
+                strParmsFilename = myEditor.TextBox2.Text
                 KryptonTextBox2.Text = strParmsFilename
             End If
         End If
-        Frm2 = Nothing
+        myEditor = Nothing
     End Sub
 
 
@@ -260,24 +260,24 @@ Partial Public Class MainForm
         frm.Show()
         ' DoEvents lets the splash paint before the slow file searches below block the UI thread.
         Application.DoEvents()
-        Dim strScriptsDirectory As ReadOnlyCollection(Of String)
+        Dim colScripts As ReadOnlyCollection(Of String)
         Dim strProgramFilesBase As String = My.Computer.FileSystem.SpecialDirectories.ProgramFiles
         Dim strDocsDirectory As String = My.Computer.FileSystem.SpecialDirectories.MyDocuments
         Dim intI As Integer
         Dim strTemp As String = ""
         Me.Text = "GnG1 " & String.Format("{0}.{1}.{2}", My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Build)
         Dim grx As Graphics = Me.CreateGraphics()
-        Dim strScale144Y As Single = 1
-        Dim strScale144X As Single = 1
+        Dim sngScale144Y As Single = 1
+        Dim sngScale144X As Single = 1
         ' Sizes are designed for 144 DPI and scaled to the screen. At 96 DPI the factor is 0.667,
         ' giving a height of 483 and a width of 699.
-        strScale144X = grx.DpiX / 144
-        strScale144Y = grx.DpiY / 144
+        sngScale144X = grx.DpiX / 144
+        sngScale144Y = grx.DpiY / 144
         grx.Dispose()
 
         Me.Cursor = Cursors.WaitCursor
-        Me.Height = CInt(724 * strScale144Y)
-        Me.Width = CInt(1048 * strScale144X)
+        Me.Height = CInt(724 * sngScale144Y)
+        Me.Width = CInt(1048 * sngScale144X)
 
         Me.Show()
         frm.Label5.Text = ""
@@ -300,18 +300,18 @@ Partial Public Class MainForm
             ' last item becomes the default selection, so an application-folder script wins when
             ' both exist.
             If My.Computer.FileSystem.DirectoryExists(strDocsDirectory & "\JALNOVIO\GnG1 Files\Scripts\") = True Then
-                strScriptsDirectory = My.Computer.FileSystem.GetFiles(strDocsDirectory & "\JALNOVIO\GnG1 Files\Scripts\", FileIO.SearchOption.SearchAllSubDirectories, "*.ZZZ")
-                For intI = 0 To strScriptsDirectory.Count - 1
-                    KryptonComboBox2.Items.Add(strScriptsDirectory(intI))
+                colScripts = My.Computer.FileSystem.GetFiles(strDocsDirectory & "\JALNOVIO\GnG1 Files\Scripts\", FileIO.SearchOption.SearchAllSubDirectories, "*.ZZZ")
+                For intI = 0 To colScripts.Count - 1
+                    KryptonComboBox2.Items.Add(colScripts(intI))
                     If frm.Visible = True Then
                         frm.Label5.Text = strTemp & "Found " & KryptonComboBox2.Items.Count.ToString.Trim & " R Scripts. "
                         frm.Label5.Refresh()
                     End If
                 Next
             End If
-            strScriptsDirectory = My.Computer.FileSystem.GetFiles(My.Application.Info.DirectoryPath & "\", FileIO.SearchOption.SearchAllSubDirectories, "*.ZZZ")
-            For intI = 0 To strScriptsDirectory.Count - 1
-                KryptonComboBox2.Items.Add(strScriptsDirectory(intI))
+            colScripts = My.Computer.FileSystem.GetFiles(My.Application.Info.DirectoryPath & "\", FileIO.SearchOption.SearchAllSubDirectories, "*.ZZZ")
+            For intI = 0 To colScripts.Count - 1
+                KryptonComboBox2.Items.Add(colScripts(intI))
                 If frm.Visible = True Then
                     frm.Label5.Text = strTemp & "Found " & KryptonComboBox2.Items.Count.ToString.Trim & " R Scripts. "
                     frm.Label5.Refresh()

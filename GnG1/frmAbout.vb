@@ -16,7 +16,7 @@ Public Class frmAbout
     ''' </summary>
     ''' <param name="sender">Parentform</param>
     ''' <param name="e">Event</param>
-    Private Sub frmAbout2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmAbout_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.KryptonLabel3.Text = System.String.Format(Me.KryptonLabel3.Text, My.Application.Info.Version.Major, My.Application.Info.Version.Minor, My.Application.Info.Version.Build, My.Application.Info.Version.Revision)
 
         Me.KryptonLabel4.Text = My.Application.Info.Copyright
