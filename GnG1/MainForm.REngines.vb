@@ -321,7 +321,7 @@ Partial Public Class MainForm
     Private Sub KryptonNumericUpDown1_ValueChanged(sender As Object, e As EventArgs) Handles KryptonNumericUpDown1.ValueChanged
         ' The control is in seconds and the timer is in milliseconds, so 2.5 becomes 2500.
         ' Timer.Interval rejects values below 1, so a value that rounds to 0 would throw here.
-        Timer2.Interval = Convert.ToInt32((KryptonNumericUpDown1.Value * 1000))
+        Timer2.Interval = Convert.ToInt32(KryptonNumericUpDown1.Value * 1000)
     End Sub
 
     ' The process that will be started, or is running.
@@ -365,8 +365,7 @@ Partial Public Class MainForm
             With TextBox7
                 ' The whole log is re-read on every tick and replaces the text. This shows the
                 ' file as it currently stands rather than only the new lines.
-                Dim f As System.String = My.Computer.FileSystem.ReadAllText(strResultDirectory & "\log.txt")
-                .Text = f
+                .Text = My.Computer.FileSystem.ReadAllText(strResultDirectory & "\log.txt")
                 ' Moving the caret to the end and scrolling keeps the newest log lines in view.
                 .SelectionStart = TextBox7.Text.Length
                 .ScrollToCaret()

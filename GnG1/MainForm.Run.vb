@@ -671,9 +671,8 @@ Partial Public Class MainForm
         Me.KryptonButton13.Visible = False
         Me.KryptonButton14.Visible = False
         Me.KryptonLabel10.Visible = True
-        Dim FormSplash As frmSplash = Nothing
 
-        getREngines(FormSplash)
+        getREngines(Nothing)
         Me.KryptonButton13.Visible = True
         Me.KryptonButton14.Visible = True
         Me.KryptonLabel10.Visible = False

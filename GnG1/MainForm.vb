@@ -111,7 +111,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub KryptonButton8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles KryptonButton8.Click
-        Dim strTempFilename As String
         'visualize file
         If File.Exists(strFilename) = False Then
             Exit Sub
@@ -123,10 +122,9 @@ Partial Public Class MainForm
         ' below.
         myEditor.ShowDialog()
         'open output file for editing
-        strTempFilename = strFilename
         ' strFilename and the text box change only when the editor holds a different path that
         ' exists on disk.
-        If strTempFilename <> myEditor.TextBox2.Text Then
+        If strFilename <> myEditor.TextBox2.Text Then
             If File.Exists(myEditor.TextBox2.Text) Then
                 strFilename = myEditor.TextBox2.Text
                 KryptonTextBox1.Text = strFilename
@@ -153,8 +151,7 @@ Partial Public Class MainForm
         myEditor.Text = "Editor - " & Path.GetFileName(strParmsFilename)
         myEditor.ShowDialog()
         'open output file for editing
-        Dim strTempFilenameScenario As String = strParmsFilename
-        If strTempFilenameScenario <> myEditor.TextBox2.Text Then
+        If strParmsFilename <> myEditor.TextBox2.Text Then
             If File.Exists(myEditor.TextBox2.Text) Then
                 strParmsFilename = myEditor.TextBox2.Text
                 KryptonTextBox2.Text = strParmsFilename

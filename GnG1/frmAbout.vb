@@ -137,7 +137,6 @@ Public Class frmAbout
             Else
                 If MessageBox.Show("Do you want to download and install the latest version?", "Update GnG1 Models", _
                         MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
-                    blnResult = False
                     blnResult = objUpd.DownloadUpdate_Progress()
                     If blnResult = False Then
                         If objUpd.blnError Then

@@ -249,8 +249,7 @@ Public Class clsWebUpdate
 
         ' Check options
         If updateFound = True And _downloadit = True And _blnError = False Then
-            Dim result As Boolean = False
-            result = DownloadUpdate_Progress()
+            DownloadUpdate_Progress()
         End If
 
         Return updateFound
@@ -309,7 +308,7 @@ Public Class clsWebUpdate
             tempfilename = My.Computer.FileSystem.GetTempFileName
             File.Delete(tempfilename)
             ' Only the folder of the temporary file is used: the download takes the setup's name
-            tempfilename = System.IO.Path.GetDirectoryName(tempfilename) & "\" & System.IO.Path.GetFileNameWithoutExtension(_setupfilename) & "_" & Convert.ToInt32(webappmajor).ToString & "-" & Convert.ToInt32(webappminor).ToString & "-" & Convert.ToInt32(webappbuild).ToString & "-" & Convert.ToInt32(webapprevision).ToString & System.IO.Path.GetExtension(_setupfilename)
+            tempfilename = System.IO.Path.GetDirectoryName(tempfilename) & "\" & System.IO.Path.GetFileNameWithoutExtension(_setupfilename) & "_" & webappmajor.ToString & "-" & webappminor.ToString & "-" & webappbuild.ToString & "-" & webapprevision.ToString & System.IO.Path.GetExtension(_setupfilename)
 
             wrtUdtFile = New FileStream(tempfilename, FileMode.Create, FileAccess.Write)
             Dim request As WebRequest = System.Net.WebRequest.Create(_url & _setupfilename)
@@ -365,9 +364,7 @@ Public Class clsWebUpdate
                 frmWebUdt.KryptonLabel2.Text = "Extracting and installing..."
                 frmWebUdt.KryptonLabel2.Refresh()
                 frmWebUdt.Refresh()
-                Dim result As Boolean = False
-                result = InstallUpdate()
-                codeuptodate = result
+                codeuptodate = InstallUpdate()
             End If
 
         Catch ex As Exception
